@@ -34,6 +34,7 @@ Namespace classFtMscLib
     Public Declare Function ftxGetPaketLoss Lib "ftMscLib.dll" (ByRef pPaketLoss As Long) As Long
     'Com-Device
     Public Declare Function ftxInitLib Lib "ftMscLib.dll" () As UInteger
+    Public Declare Function ftxCloseLib Lib "ftMscLib.dll" () As UInteger
 
     ''' <summary>
     ''' Returns the device handle. The error code comes back through pError, and that code, not the
@@ -117,6 +118,8 @@ Namespace classFtMscLib
     Public Declare Function ftxSetRoboTxMessage Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger, ByVal pRoboTxNr As Integer, ByVal pMessage As String) As UInteger
 
     Public Declare Function ftxSetUniConfig Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger, ByVal pRoboTXNr As Integer, ByVal pIo As Integer, ByVal pMod As UInteger, ByVal pStatus As Boolean) As UInteger
+    Public Declare Function ftxSetOutMotorConfig Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger, ByVal pRoboTXNr As Integer, ByVal pIo As Integer, ByVal pStatus As Boolean) As UInteger
+    Public Declare Function ftxSetOutMotorValues Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger, ByVal pRoboTXNr As Integer, ByVal pIo As Integer, ByVal pDutyP As Integer, ByVal pDutyM As Integer, ByVal pBrake As Boolean) As UInteger
     ''' <summary>
     ''' pValue and pStatus are ByRef, so variables must be passed for the library to write into.
     ''' </summary>
