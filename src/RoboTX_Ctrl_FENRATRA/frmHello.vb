@@ -232,7 +232,7 @@ Public Class frmHello
         Else
                     ' Accepts "COM" in any case with a digit right after it, for example "COM3" or
                     ' "com12".
-                    If UCase(Strings.Left(stext, 3)) = "COM" And _
+                    If UCase(Strings.Left(stext, 3)) = "COM" AndAlso _
                     (Char.IsNumber(stext, 3) = True) Then
                         btnComConnect.Enabled = True
                     Else

@@ -280,7 +280,7 @@ Public Class frmHello
             btnComConnect.Enabled = False
         Else
             ' Only names of the form "COM" followed by a digit enable the connect button.
-            If (UCase(Strings.Left(comSelection, 3)) = "COM") And (Char.IsNumber(comSelection, 3)) Then
+            If (UCase(Strings.Left(comSelection, 3)) = "COM") AndAlso (Char.IsNumber(comSelection, 3)) Then
                 btnComConnect.Enabled = True
             Else
                 btnComConnect.Enabled = False
