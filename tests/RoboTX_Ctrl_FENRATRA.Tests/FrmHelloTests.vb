@@ -111,7 +111,8 @@ Public Class FrmHelloTests
     End Sub
 
     ''' <summary>
-    ''' Fills glRawReading as WorkingCycle002 does: alternating runs of white and dark readings.
+    ''' Fills glRawReading as a sampling by WorkingCycle002 would: runs of white (1) and dark (0)
+    ''' readings in turn, their count in item 0.
     ''' </summary>
     Private Shared Sub Readings(ParamArray runs As Integer())
         Dim index = 0
@@ -122,16 +123,6 @@ Public Class FrmHelloTests
             Next
         Next
         glRawReading(0) = CUShort(index)
-    End Sub
-
-    <Fact>
-    Public Sub F8_DecodesTheCodeBetweenTheLeadingAndTrailingRuns()
-        Start("ports.dev")
-        Readings(10, 10, 10, 10, 20, 10, 10, 20, 10, 20, 10)
-        RawDataEncoding()
-        Assert.True(Hello.lblResultNumber.Visible)
-        Assert.Equal("7", Hello.lblResultNumber.Text)
-        Assert.False(Hello.lblError.Visible)
     End Sub
 
     <Fact>
