@@ -1,8 +1,8 @@
 Namespace My
 
     ''' <summary>
-    ''' The program's start: My.Application opens RoboTX_MelvoVex's frmHello, its default instance, as
-    ''' the main form and ends when it closes.
+    ''' The start of RoboTX_MelvoVex: My.Application shows the default instance of its frmHello
+    ''' as the main form and ends when that form closes.
     ''' </summary>
     Partial Friend Class MyApplication
 
