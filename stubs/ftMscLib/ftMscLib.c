@@ -53,6 +53,7 @@ static const struct { u32 code; const char *text; } error_texts[] = {
 #define LIB_VERSION_STR "1.1.0"
 #define FW_VERSION 0x01021Eu /* 1.2.30 */
 #define FW_VERSION_STR "1.2.30"
+#define SERIAL "00000042"
 
 #define MAX_PORTS 32
 #define MAX_STEPS 4096
@@ -245,8 +246,8 @@ static u32 identity(u32 handle, char *buffer, u32 length, const char *text) {
 }
 
 EXPORT u32 ftxGetRoboTxDevName(u32 h, int nr, char *b, u32 n) { (void)nr; return identity(h, b, n, "TX stand-in"); }
-EXPORT u32 ftxGetSerialNrStrg(u32 h, char *b, u32 n) { return identity(h, b, n, "00000042"); }
-EXPORT u32 ftxGetRoboTxSerialStr(u32 h, int nr, char *b, u32 n) { (void)nr; return identity(h, b, n, "00000042"); }
+EXPORT u32 ftxGetSerialNrStrg(u32 h, char *b, u32 n) { return identity(h, b, n, SERIAL); }
+EXPORT u32 ftxGetRoboTxSerialStr(u32 h, int nr, char *b, u32 n) { (void)nr; return identity(h, b, n, SERIAL); }
 EXPORT u32 ftxGetRoboTxFwStr(u32 h, int nr, char *b, u32 n) { (void)nr; return identity(h, b, n, FW_VERSION_STR); }
 EXPORT u32 ftxGetRoboTxHwStr(u32 h, int nr, char *b, u32 n) { (void)nr; return identity(h, b, n, "stand-in hardware 1"); }
 EXPORT u32 ftxGetRoboTxDllStr(u32 h, int nr, char *b, u32 n) { (void)nr; return identity(h, b, n, LIB_VERSION_STR); }
