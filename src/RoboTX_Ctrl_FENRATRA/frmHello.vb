@@ -116,6 +116,11 @@ Public Class frmHello
 
     Sub OperationLogAddItem(ByVal NewItem As Object)
 
+        ' A line from another thread, such as DoOpenComDevice's task, is added on the form's own.
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of Object)(AddressOf OperationLogAddItem), NewItem)
+            Return
+        End If
         lstbOperationLog.Items.Add(NewItem)
         Dim newIndex As Integer = lstbOperationLog.Items.Count - 1
         ' Selecting and then deselecting the new entry scrolls the list to it without leaving it

@@ -21,10 +21,10 @@ Module modGlobalVar
     Public glRawReading(10000) As UInt16
     Public glRawDataReady As Boolean = False
     ''' <summary>
-    ''' Run lengths of equal readings built from glRawReading; item 0 holds the run count, so only
-    ''' 100 runs fit.
+    ''' Run lengths of equal readings built from glRawReading; item 0 holds the run count. A scan
+    ''' has no more runs than readings, so it is as long as glRawReading.
     ''' </summary>
-    Public glRawSummary(100) As UInt32
+    Public glRawSummary(10000) As UInt32
 
 End Module
 End Namespace

@@ -43,8 +43,8 @@ Module modMainWC002
                 ' Spacing between samples, and so their count, depends on the system timer.
                 Threading.Thread.Sleep(1)
             Loop While loopDeadline > Now()
-            glRawReading(0) = loopCount
-            frmHello.OperationLogAddItem("          " & loopCount & " raw data items collected")
+            glRawReading(0) = loopCount - 1
+            frmHello.OperationLogAddItem("          " & glRawReading(0) & " raw data items collected")
             ' WorkingCycle001 decodes this capture when the carrier next stops at an end switch.
             glRawDataReady = True
         End If

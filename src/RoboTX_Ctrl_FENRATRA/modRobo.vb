@@ -63,7 +63,7 @@ Module modRobo
         Dim uiComAvilableMax As UInteger
         Dim uiErrorValue As UInteger
         Dim uiTextResult As UInteger
-        Dim uildx As UInteger
+        Dim uildx As Integer
 
         Dim sTextZtc As New System.Text.StringBuilder(45)
         Dim sTextCom As New System.Text.StringBuilder(45)
@@ -95,7 +95,7 @@ Module modRobo
         ' how many ports are avaible?
         uiComAvilableMax = ftxGetAvailableComPorts(Nothing)
         frmHello.OperationLogAddItem("")
-        For uildx = 0 To uiComAvilableMax - 1
+        For uildx = 0 To CInt(uiComAvilableMax) - 1
             sTextZtc = New System.Text.StringBuilder(100)
             sTextCom = New System.Text.StringBuilder(100)
             uiErrorValue = ftxEnumComPorts(uildx, sTextZtc, 100)
@@ -168,14 +168,15 @@ Module modRobo
         glComSelectionMod = Replace(Microsoft.VisualBasic.Left(ComSelection, 5), " ", "")
 
 
-        ' connect to serial com device
+        ' connect to serial com device; the task logs to this thread's form, not to its own
         MyTask = System.Threading.Tasks.Task.Factory.StartNew( _
-            Sub()
-                DoOpenComDevice()
-            End Sub)
+            Sub(logForm)
+                DoOpenComDevice(logForm)
+            End Sub, frmHello)
 
-        ' wait until task is closed
+        ' wait until task is closed, then let its log lines in
         MyTask.Wait()
+        System.Windows.Forms.Application.DoEvents()
 
 
         ' check connection result
@@ -410,9 +411,10 @@ Module modRobo
     End Sub
 
     ''' <summary>
-    ''' No On Error Resume Next here, so failures surface to the task that runs this routine.
+    ''' No On Error Resume Next here, so failures surface to the task that runs this routine. It logs
+    ''' to logForm, the form of the thread that started the task.
     ''' </summary>
-    Public Sub DoOpenComDevice()
+    Public Sub DoOpenComDevice(ByVal logForm As frmHello)
 
         Dim uiErrorValue As UInteger
         Dim ComHdl As UInteger
@@ -424,11 +426,11 @@ Module modRobo
 
         sTextZtc = New System.Text.StringBuilder(100)
         uiErrorValue = ftxGetLibErrorString(ComHdl, 1, sTextZtc, 40)
-        frmHello.OperationLogAddItem("")
+        logForm.OperationLogAddItem("")
         If ComHdl = 0 Then
-            frmHello.OperationLogAddItem("OK:    connection to RoboTX controller result: " & sTextZtc.ToString)
+            logForm.OperationLogAddItem("OK:    connection to RoboTX controller result: " & sTextZtc.ToString)
         Else
-            frmHello.OperationLogAddItem("ERROR: connection to RoboTX controller result: " & sTextZtc.ToString)
+            logForm.OperationLogAddItem("ERROR: connection to RoboTX controller result: " & sTextZtc.ToString)
         End If
 
     End Sub

@@ -135,6 +135,15 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
+    Public Sub F8_DecodesAScanOfMoreThanAHundredRuns()
+        Start("ports.dev")
+        ' A hundred narrow runs of noise, then the bars of "0" and one last run.
+        Readings(Enumerable.Repeat(1, 100).Concat({10, 10, 10, 20, 20, 10, 20, 10, 10, 10}).ToArray())
+        RawDataEncoding()
+        Assert.Equal("0", Hello.lblResultNumber.Text)
+    End Sub
+
+    <Fact>
     Public Sub F8_ShowsErrorWhenNoWidthsGiveOneDigit()
         Start("ports.dev")
         Readings(10, 10, 10, 10, 10, 10, 10, 10, 10, 10, 10)
