@@ -151,7 +151,9 @@ Public Class frmHello
             'activate startpos. scrollbar
             picLogikDiagramScrollBar.Enabled = True
         Else
-            'change to process stopped
+            'change to process stopped; a running recording is stopped as by cmdStop, which saves
+            'the values that cmdStart restores
+            Call cmdStop.PerformClick()
             tmrWorkingCycle001.Enabled = False
             tmrWorkingCycle002.Enabled = False
             tmrWorkingCycle003.Enabled = False
@@ -181,6 +183,11 @@ Public Class frmHello
     ''' <param name="NewItem"></param>
     ''' <remarks></remarks>
     Public Sub OperationLogAddItem(ByVal NewItem As Object)
+        ' A line from another thread, such as DoOpenComDevice's task, is added on the form's own.
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of Object)(AddressOf OperationLogAddItem), NewItem)
+            Return
+        End If
         ' Add the item 
         lstbOperationLog.Items.Add(NewItem)
         ' Identifies the index of the last item in the ListBox.Items collection.
@@ -417,6 +424,7 @@ Public Class frmHello
             Call WriteLabels()
             Call ReWritePicFrame(glDataColMax - 20, 20)
         End If
+        g.Dispose()
     End Sub
 #End Region 'writePictureBoxFrame()
 
@@ -527,6 +535,7 @@ Public Class frmHello
             End If
             xPosInitial = xPosInitial + xStep
         Next i
+        g.Dispose()
     End Sub
 
 
@@ -588,9 +597,10 @@ Public Class frmHello
             intervUnit = "ms"
         End If
         ' Samples taken at the old rate would not fit the new time scale, so stop and clear are
-        ' triggered before the labels are written again.
+        ' triggered before the labels are written again. Clear runs even while its button is
+        ' disabled, as it is with the process stopped.
         Call cmdStop.PerformClick()
-        Call cmdClear.PerformClick()
+        Call cmdClear_Click(cmdClear, EventArgs.Empty)
         Call WriteLabels()
     End Sub
 

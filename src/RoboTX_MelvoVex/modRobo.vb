@@ -104,13 +104,13 @@ Module modRobo
     Dim lComGet As UInteger
     Dim lComChannel As StringBuilder
     Dim i As Integer
-    Dim n As UInteger
+    Dim n As Integer
 
     lComGet = ftxGetAvailableComPorts(0)
 
     frmHello.OperationLogAddItem("")
     ' i is never assigned, so it is 0 and the loop starts at index 0.
-    For n = i To lComGet - 1
+    For n = i To CInt(lComGet) - 1
       ' get next com channel and its result
       lComChannel = New StringBuilder(100)
       lErrMsg = New StringBuilder(100)
@@ -194,9 +194,11 @@ Module modRobo
     ' gives "COM12", but COM123 is cut to "COM12".
     glComSelectionMod = Replace(Microsoft.VisualBasic.Left(ComSelection, 5), " ", "")
     ' glComSelectionMod must be set before this, because DoOpenComDevice reads it. Wait blocks
-    ' this thread until the open returns, which can take up to a minute.
-    lTask = Task.Factory.StartNew(AddressOf DoOpenComDevice)
+    ' this thread until the open returns, which can take up to a minute; DoEvents then lets in
+    ' the lines that the task logged to this thread's form.
+    lTask = Task.Factory.StartNew(Sub(logForm) DoOpenComDevice(logForm), frmHello)
     lTask.Wait()
+    Application.DoEvents()
 
     ' 2.2 check the handle to the RoboTX controller, return value
 
@@ -490,9 +492,10 @@ Module modRobo
 
   ''' <summary>
   ''' Runs through a Task from DoComConnection. It has no On Error handler, so an exception here is
-  ''' rethrown by lTask.Wait there. The baud rate is fixed at 38400.
+  ''' rethrown by lTask.Wait there. The baud rate is fixed at 38400. It logs to logForm, the form
+  ''' of the thread that started the task.
   ''' </summary>
-  Public Sub DoOpenComDevice()
+  Public Sub DoOpenComDevice(ByVal logForm As frmHello)
     Dim lErrCde As UInteger
     Dim lErrExeThd As UInteger
 
@@ -505,11 +508,11 @@ Module modRobo
 
     lErrMsg = New StringBuilder(100)
     lErrCde = ftxGetLibErrorString(lErrExeThd, 1, lErrMsg, 40)
-    frmHello.OperationLogAddItem("")
+    logForm.OperationLogAddItem("")
     If lErrExeThd = 0 Then
-      frmHello.OperationLogAddItem("OK:    connection to RoboTX controller result: " + lErrMsg.ToString)
+      logForm.OperationLogAddItem("OK:    connection to RoboTX controller result: " + lErrMsg.ToString)
     Else
-      frmHello.OperationLogAddItem("ERROR: connection to RoboTX controller result: " + lErrMsg.ToString)
+      logForm.OperationLogAddItem("ERROR: connection to RoboTX controller result: " + lErrMsg.ToString)
     End If
 
   End Sub

@@ -119,6 +119,17 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
+    Public Sub M5_M7_ProcessOffAndOnThenContinueKeepsTheChartsTime()
+        Record(45)
+        Hello.btnMainOperation.PerformClick()
+        Dim shown = Labels()
+        Hello.btnMainOperation.PerformClick()
+        Hello.cmdStart.PerformClick()
+        Assert.Equal(shown, Labels())
+        Assert.True(Hello.tmrWorkingCycle001.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub M8_ClearEmptiesTheChartAndTheData()
         Record(5)
         Hello.cmdStop.PerformClick()
@@ -130,12 +141,14 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M9_RateSetsTheTimerAndTheLabels()
-        Start("ports.dev")
+    Public Sub M9_RateSetsTheTimerAndTheLabelsAndClearsTheRecording()
+        Record(3)
+        Hello.btnMainOperation.PerformClick()
         Hello.cboDrawRate.SelectedItem = "250ms"
         Assert.Equal(250, Hello.tmrWorkingCycle001.Interval)
         Assert.Equal({"0ms", "2500ms", "5000ms", "7500ms", "10000ms"}, Labels())
         Assert.Equal("start", Hello.cmdStart.Text)
+        Assert.Equal(0, glDataColMax)
     End Sub
 
     <Fact>
