@@ -47,7 +47,7 @@ Namespace classFtMscLib
     Public Declare Function ftxGetComStatus Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger) As UInteger
 
     'Zustand des BackupBuffers loeschen
-    Public Declare Function ftxBackupReset Lib "ftMscLib.dll" (ByVal pFtHandle As Long) As Long
+    Public Declare Function ftxBackupReset Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger) As UInteger
 
     ' Typendeklaration
     Public Declare Function ftxGetSerialNrStrg Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger, ByVal pSerienNummer As System.Text.StringBuilder, ByVal pBufferLen As UInteger) As UInteger
@@ -63,13 +63,13 @@ Namespace classFtMscLib
 
     Public Declare Function ftxGetLongNameStrg Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger, ByVal pLongName As System.Text.StringBuilder, ByVal pBufferLen As UInteger) As UInteger
 
-    Public Declare Function ftxClearPowerUpDone Lib "ftMscLib.dll" (ByVal pFtHandle As Long) As Long
+    Public Declare Function ftxClearPowerUpDone Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger) As UInteger
 
     ' Ab hier wurde alles ge‰ndert ; bzw hinzugef¸gt
     ''''''''''''''''''''''''''''''''''''''''''''''''
 
     ' Robotx
-    Public Declare Function ftxGetDeviceStatus Lib "ftMscLib.dll" (ByVal pFtHandle As Long, ByVal EaxId As Long, ByVal pGetStatusPara As Long) As Long
+    Public Declare Function ftxGetDeviceStatus Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger, ByVal EaxId As Integer, ByVal pGetStatusPara As UInteger) As UInteger
 
     ''' <summary>
     ''' These return a status code, not a Boolean. Callers compare it with specific values: 0 for a
