@@ -18,7 +18,6 @@ Module modRobo
     Dim lVersionCodeTmp As String
     Dim lV1, lV2, lV3 As String
     Dim lLenght As Integer
-    Dim ReturnCode As String
 
     ' Base 2 output has no leading zeros, so the length depends on the value and each 8-digit
     ' slice is length-checked first.
@@ -42,11 +41,9 @@ Module modRobo
 
     lV1 = Microsoft.VisualBasic.Right(lVersionCodeTmp, 8)
 
-    ReturnCode = Convert.ToString(Convert.ToUInt32(lV1, 2)) & "." & _
-                 Convert.ToString(Convert.ToUInt32(lV2, 2)) & "." & _
-                 Convert.ToString(Convert.ToUInt32(lV3, 2))
-
-    VersionEncode = ReturnCode
+    VersionEncode = Convert.ToUInt32(lV1, 2) & "." & _
+                    Convert.ToUInt32(lV2, 2) & "." & _
+                    Convert.ToUInt32(lV3, 2)
 
   End Function
 
@@ -103,14 +100,12 @@ Module modRobo
     ' detect number of available com channels
     Dim lComGet As UInteger
     Dim lComChannel As StringBuilder
-    Dim i As Integer
     Dim n As Integer
 
-    lComGet = ftxGetAvailableComPorts(0)
+    lComGet = ftxGetAvailableComPorts(classFtMscLib.FtLibConst.ALL_PORTS)
 
     frmHello.OperationLogAddItem("")
-    ' i is never assigned, so it is 0 and the loop starts at index 0.
-    For n = i To CInt(lComGet) - 1
+    For n = 0 To CInt(lComGet) - 1
       ' get next com channel and its result
       lComChannel = New StringBuilder(100)
       lErrMsg = New StringBuilder(100)
@@ -160,7 +155,7 @@ Module modRobo
     lErrRes = ftxGetLibErrorString(lErrCde, 1, lErrMsg, 40)
     frmHello.OperationLogAddItem("")
     ' ftxIsLibInit reports an initialised library with this code, not 0.
-    If (lErrCde = &HE0001286UI) Then
+    If (lErrCde = classFtMscLib.FtLibConst.FTLIB_ERR_LIB_IS_INITIALIZED) Then
       frmHello.OperationLogAddItem("OK:    initalization check of libarary result: " + lErrMsg.ToString)
     Else
       frmHello.OperationLogAddItem("ERROR: initalization check of libarary result: " + lErrMsg.ToString)
@@ -172,16 +167,15 @@ Module modRobo
     ' get the library version of the library (just to inform you)
 
     ' get library firmware version method 1, return value
-    Dim lVersion As UInteger
-    Dim lVersion2 As String
-    lVersion2 = VersionEncode(ftxGetLibVersion())
+    Dim lVersion As String
+    lVersion = VersionEncode(ftxGetLibVersion())
     frmHello.OperationLogAddItem("")
-    frmHello.OperationLogAddItem("INFO:  check library (ftMscLib.dll) version (method 1): " & lVersion2)
+    frmHello.OperationLogAddItem("INFO:  check library (ftMscLib.dll) version (method 1): " & lVersion)
 
     ' get library firmware version method 2, return value
     lErrMsg = New StringBuilder(100)
 
-    lVersion = ftxGetLibVersionStr(lErrMsg, 100)
+    lErrCde = ftxGetLibVersionStr(lErrMsg, 100)
     frmHello.OperationLogAddItem("INFO:  check library (ftMscLib.dll) version (method 2): " + lErrMsg.ToString)
 
     ' ======================================================================
@@ -264,8 +258,8 @@ Module modRobo
     lErrRes = ftxGetLibErrorString(lErrCde, 1, lErrMsg, 40)
     frmHello.OperationLogAddItem("")
     ' This code counts as an active transfer area after the start. DoComDisonnection expects
-    ' &HE00012A6 after the stop.
-    If (lErrCde = &HE00012A5UI) Then
+    ' FTLIB_ERR_THREAD_NOT_RUNNING after the stop.
+    If (lErrCde = classFtMscLib.FtLibConst.FTLIB_ERR_THREAD_IS_RUNNING) Then
       frmHello.OperationLogAddItem("OK:    transfer area check result: " + lErrMsg.ToString)
     Else
       frmHello.OperationLogAddItem("ERROR: transfer area check result: " + lErrMsg.ToString)
@@ -278,9 +272,7 @@ Module modRobo
 
     ' 5.1 transfer a message to RoboTXController Display, return value
 
-    Dim part1 As String
-    part1 = System.Windows.Forms.SystemInformation.ComputerName
-    lErrCde = ftxSetRoboTxMessage(glFtHdl, 0, "wireless remote I/O in operation, current master is " & part1)
+    lErrCde = ftxSetRoboTxMessage(glFtHdl, 0, "wireless remote I/O in operation, current master is " & System.Windows.Forms.SystemInformation.ComputerName)
 
     ' 5.2 transfer a message to RoboTXController Display, get result
 
@@ -361,7 +353,7 @@ Module modRobo
     lErrMsg = New StringBuilder(100)
     lErrRes = ftxGetLibErrorString(lErrCde, 1, lErrMsg, 40)
     frmHello.OperationLogAddItem("")
-    If (lErrCde = &HE00012A6UI) Then
+    If (lErrCde = classFtMscLib.FtLibConst.FTLIB_ERR_THREAD_NOT_RUNNING) Then
       frmHello.OperationLogAddItem("OK:    transfer area check result: " + lErrMsg.ToString)
     Else
       frmHello.OperationLogAddItem("ERROR: transfer area check result: " + lErrMsg.ToString)
@@ -398,7 +390,7 @@ Module modRobo
     lErrRes = ftxGetLibErrorString(lErrCde, 1, lErrMsg, 40)
     frmHello.OperationLogAddItem("")
     ' After closing, this code is expected from the handle check, unlike 0 when connecting.
-    If (lErrCde = &HE0001103UI) Then
+    If (lErrCde = classFtMscLib.FtLibConst.FTLIB_ERR_DEVICE_NOT_OPEN) Then
       frmHello.OperationLogAddItem("OK:    handle check to RoboTX controller result: " + lErrMsg.ToString)
     Else
       frmHello.OperationLogAddItem("ERROR: handle check to RoboTX controller result: " + lErrMsg.ToString)
@@ -446,14 +438,13 @@ Module modRobo
     frmHello.OperationLogAddItem("INFO:  RoboTX Controller firmware version result (type 1): " + lErrMsg.ToString)
 
     ' 1.5 get RoboTXController firmware version method 2, return value
-    Dim lErrMsg2 As UInteger
-    Dim lErrMsg4 As UInteger
-    Dim lVersion2 As String
-    ' The value arrives through lErrMsg4 and is decoded by VersionEncode. Below 65536 the decoded
+    Dim lFwVersion As UInteger
+    Dim lVersion As String
+    ' The value arrives through lFwVersion and is decoded by VersionEncode. Below 65536 the decoded
     ' text is Nothing, and only the label is logged.
-    lErrMsg2 = ftxGetRoboTxFwVal(glFtHdl, 0, lErrMsg4)
-    lVersion2 = VersionEncode(lErrMsg4)
-    frmHello.OperationLogAddItem("INFO:  RoboTX Controller firmware version result (type 2): " + lVersion2)
+    lErrCde = ftxGetRoboTxFwVal(glFtHdl, 0, lFwVersion)
+    lVersion = VersionEncode(lFwVersion)
+    frmHello.OperationLogAddItem("INFO:  RoboTX Controller firmware version result (type 2): " + lVersion)
 
     ' 1.6 get RoboTXController hardware version, return value
     lErrMsg = New StringBuilder(100)
@@ -497,19 +488,19 @@ Module modRobo
   ''' </summary>
   Public Sub DoOpenComDevice(ByVal logForm As frmHello)
     Dim lErrCde As UInteger
-    Dim lErrExeThd As UInteger
+    Dim lOpenErrCde As UInteger
 
     Dim lErrMsg As StringBuilder = New StringBuilder(45)
 
     ' 2.1 set com device parameters for com communication return value
-    glFtHdl = ftxOpenComDevice(glComSelectionMod, 38400, lErrExeThd)
+    glFtHdl = ftxOpenComDevice(glComSelectionMod, 38400, lOpenErrCde)
 
     ' 2.2 set com device parameters for com communication get result
 
     lErrMsg = New StringBuilder(100)
-    lErrCde = ftxGetLibErrorString(lErrExeThd, 1, lErrMsg, 40)
+    lErrCde = ftxGetLibErrorString(lOpenErrCde, 1, lErrMsg, 40)
     logForm.OperationLogAddItem("")
-    If lErrExeThd = 0 Then
+    If lOpenErrCde = 0 Then
       logForm.OperationLogAddItem("OK:    connection to RoboTX controller result: " + lErrMsg.ToString)
     Else
       logForm.OperationLogAddItem("ERROR: connection to RoboTX controller result: " + lErrMsg.ToString)
