@@ -63,7 +63,7 @@ Module modRobo
         Dim uiComAvilableMax As UInteger
         Dim uiErrorValue As UInteger
         Dim uiTextResult As UInteger
-        Dim uildx As Integer
+        Dim comIndex As Integer
 
         Dim sTextZtc As New System.Text.StringBuilder(45)
         Dim sTextCom As New System.Text.StringBuilder(45)
@@ -95,14 +95,14 @@ Module modRobo
         ' how many ports are avaible?
         uiComAvilableMax = ftxGetAvailableComPorts(Nothing)
         frmHello.OperationLogAddItem("")
-        For uildx = 0 To CInt(uiComAvilableMax) - 1
+        For comIndex = 0 To CInt(uiComAvilableMax) - 1
             sTextZtc = New System.Text.StringBuilder(100)
             sTextCom = New System.Text.StringBuilder(100)
-            uiErrorValue = ftxEnumComPorts(uildx, sTextZtc, 100)
+            uiErrorValue = ftxEnumComPorts(comIndex, sTextZtc, 100)
             ' Enumeration treats any code below 100 as success, not just 0 as the other checks do.
             If uiErrorValue < 100 Then
                 ' get requestes com ports
-                glComChannels(uildx) = sTextZtc.ToString
+                glComChannels(comIndex) = sTextZtc.ToString
                 frmHello.OperationLogAddItem("OK:    found channel " & sTextZtc.ToString)
             Else
                 ftxGetLibErrorString(uiErrorValue, 1, sTextCom, 40)
@@ -126,7 +126,6 @@ Module modRobo
         Dim uiErrorValue As UInteger
         Dim uiTextResult As UInteger
         Dim sTextZtc As New System.Text.StringBuilder(45)
-        Dim sTextCom As String
 
         Dim sUiDestValue As String
         Dim uiDestValue As UInteger
@@ -235,9 +234,8 @@ Module modRobo
 
 
         ' set messages to display in RoboPro when connected to the controller
-        sTextCom = System.Windows.Forms.SystemInformation.ComputerName()
         ' The text names this computer so the controller shows which host is connected.
-        uiErrorValue = ftxSetRoboTxMessage(glFtHdl, 0, "wireless remote I/O in operation, current master is " & sTextCom)
+        uiErrorValue = ftxSetRoboTxMessage(glFtHdl, 0, "wireless remote I/O in operation, current master is " & System.Windows.Forms.SystemInformation.ComputerName())
 
         sTextZtc = New System.Text.StringBuilder(100)
         uiTextResult = ftxGetLibErrorString(uiErrorValue, 1, sTextZtc, 40)
@@ -417,17 +415,16 @@ Module modRobo
     Public Sub DoOpenComDevice(ByVal logForm As frmHello)
 
         Dim uiErrorValue As UInteger
-        Dim ComHdl As UInteger
+        Dim openError As UInteger
         Dim sTextZtc As New System.Text.StringBuilder(45)
 
-        ' glFtHdl receives the device handle while ComHdl receives the error code, which is why
-        ' ComHdl and not the handle is compared with 0.
-        glFtHdl = ftxOpenComDevice(glComSelectionMod, 38400, ComHdl)
+        ' glFtHdl receives the device handle and openError the error code, which is compared with 0.
+        glFtHdl = ftxOpenComDevice(glComSelectionMod, 38400, openError)
 
         sTextZtc = New System.Text.StringBuilder(100)
-        uiErrorValue = ftxGetLibErrorString(ComHdl, 1, sTextZtc, 40)
+        uiErrorValue = ftxGetLibErrorString(openError, 1, sTextZtc, 40)
         logForm.OperationLogAddItem("")
-        If ComHdl = 0 Then
+        If openError = 0 Then
             logForm.OperationLogAddItem("OK:    connection to RoboTX controller result: " & sTextZtc.ToString)
         Else
             logForm.OperationLogAddItem("ERROR: connection to RoboTX controller result: " & sTextZtc.ToString)
