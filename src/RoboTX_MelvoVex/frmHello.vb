@@ -85,11 +85,11 @@ Public Class frmHello
         'list Com channels to select one for Robo TX controller connection
         Call ListComChannels()
         ' write com channels to  combo box
-        Dim glComCount As Integer = 0
+        Dim comIndex As Integer = 0
         ' glComChannels must end with an "EOF" entry, because the loop stops only there.
-        While glComChannels(glComCount) <> "EOF"
-            cboComConnections.Items.Add(glComChannels(glComCount))
-            glComCount += 1
+        While glComChannels(comIndex) <> "EOF"
+            cboComConnections.Items.Add(glComChannels(comIndex))
+            comIndex += 1
         End While
         'write form title to form
         Me.Text = Application.ProductName & "   version " & Application.ProductVersion & "   for fischertechnik Robo TX Controller   " & Application.CompanyName
@@ -674,23 +674,23 @@ Public Class frmHello
         Call picLogikDiagram.Refresh()
         Dim picLogikDiagramScroll = picLogikDiagramScrollBar.Value
         Dim myIntervalCount As Integer
-        Dim myIntervCount As Integer
+        Dim myIntervIndex As Integer
         Dim myDataCount As Integer
         'calculate the count of intervals
         myIntervalCount = CType((Int(glDataColMax / 10) + 1), Integer)
         'calculate the new interval postition according to the scroll value
-        myIntervCount = CType(Int(myIntervalCount * (picLogikDiagramScroll / 100)), Integer)
+        myIntervIndex = CType(Int(myIntervalCount * (picLogikDiagramScroll / 100)), Integer)
         ' At 100 percent the group index would equal the group count and start past the data, so
         ' it is held at the last group.
-        If myIntervCount = myIntervalCount Then myIntervCount = myIntervalCount - 1
-        intervStartVisible = myIntervCount * 10 * intervValue
+        If myIntervIndex = myIntervalCount Then myIntervIndex = myIntervalCount - 1
+        intervStartVisible = myIntervIndex * 10 * intervValue
         Call WriteLabels()
         'calculate the count of datafields to be displayed
-        myDataCount = CType(glDataColMax - myIntervCount * 10, Integer)
+        myDataCount = glDataColMax - myIntervIndex * 10
         ' The box holds 40 steps of 25 px, so at most 40 samples are redrawn. Example: 57 samples
         ' starting at 30 give 27.
         If myDataCount > 40 Then myDataCount = 40
-        Call ReWritePicFrame(CType(myIntervCount * 10, Integer), myDataCount)
+        Call ReWritePicFrame(myIntervIndex * 10, myDataCount)
     End Sub
 
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
@@ -706,7 +706,7 @@ Public Class frmHello
             ' Row 0 is the baseline and is not written. The time is (i - 1) * intervValue, so the
             ' first sample is at 0. Example: at 250 ms, row 3 is written with time 500.
             For i = 1 To glDataColMax
-                fs.WriteLine(CType(i, String) & ";" & CType((i - 1) * intervValue, String) & ";" & CType(glDataCol(i, 1), String) & ";" & CType(glDataCol(i, 2), String) & ";" & CType(glDataCol(i, 3), String) & ";" & CType(glDataCol(i, 4), String) & ";" & CType(glDataCol(i, 5), String) & ";" & CType(glDataCol(i, 6), String) & ";" & CType(glDataCol(i, 7), String) & ";" & CType(glDataCol(i, 8), String))
+                fs.WriteLine(i & ";" & (i - 1) * intervValue & ";" & glDataCol(i, 1) & ";" & glDataCol(i, 2) & ";" & glDataCol(i, 3) & ";" & glDataCol(i, 4) & ";" & glDataCol(i, 5) & ";" & glDataCol(i, 6) & ";" & glDataCol(i, 7) & ";" & glDataCol(i, 8))
             Next
             ' Close the file.
             fs.Close()
