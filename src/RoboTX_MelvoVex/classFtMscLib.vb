@@ -25,7 +25,7 @@ Public Class classFtMscLib
 #Region "Version Info Declarations"
         '' Version Info Declarations **************************************************************
         <System.Runtime.InteropServices.DllImport(dllpath, EntryPoint:="ftxGetLibVersionStr", CallingConvention:=System.Runtime.InteropServices.CallingConvention.Cdecl)>
-        Public Shared Function ftxGetLibVersionStr(<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal Foo2 As StringBuilder, ByVal len As UInt32) As UInt32
+        Public Shared Function ftxGetLibVersionStr(<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal buff As StringBuilder, ByVal len As UInt32) As UInt32
         End Function
         ''' <summary>
         ''' Numeric form of ftxGetLibVersionStr. It needs no buffer.
@@ -59,18 +59,18 @@ Public Class classFtMscLib
         End Function
         ''' <summary>
         ''' With no MarshalAs, the String is sent as an ANSI char pointer, which is the DllImport
-        ''' default character set. The third argument is passed by reference so the library can
-        ''' write into it.
+        ''' default character set. The error code is passed by reference so the library can write
+        ''' into it.
         ''' </summary>
         <System.Runtime.InteropServices.DllImport(dllpath, EntryPoint:="ftxOpenComDevice", CallingConvention:=System.Runtime.InteropServices.CallingConvention.Cdecl)>
-        Public Shared Function ftxOpenComDevice(comStr As String, bdr As UInt32, ByRef uint As UInt32) As UInt32
+        Public Shared Function ftxOpenComDevice(comStr As String, bdr As UInt32, ByRef errCode As UInt32) As UInt32
         End Function
         ''' <summary>
         ''' This takes the same arguments as ftxOpenComDevice, except that the port is given as a
-        ''' number: comStr is a UInt32 here.
+        ''' number.
         ''' </summary>
         <System.Runtime.InteropServices.DllImport(dllpath, EntryPoint:="ftxOpenComDeviceNr", CallingConvention:=System.Runtime.InteropServices.CallingConvention.Cdecl)>
-        Public Shared Function ftxOpenComDeviceNr(comStr As UInt32, bdr As UInt32, ByRef uint As UInt32) As UInt32
+        Public Shared Function ftxOpenComDeviceNr(comNr As UInt32, bdr As UInt32, ByRef errCode As UInt32) As UInt32
         End Function
         <System.Runtime.InteropServices.DllImport(dllpath, EntryPoint:="ftxInitLib", CallingConvention:=System.Runtime.InteropServices.CallingConvention.Cdecl)>
         Public Shared Function ftxInitLib() As UInt32

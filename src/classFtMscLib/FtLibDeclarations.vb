@@ -65,7 +65,7 @@ Namespace classFtMscLib
 
     Public Declare Function ftxClearPowerUpDone Lib "ftMscLib.dll" (ByVal pFtHandle As UInteger) As UInteger
 
-    ' Ab hier wurde alles ge‰ndert ; bzw hinzugef¸gt
+    ' Ab hier wurde alles geändert ; bzw hinzugefügt
     ''''''''''''''''''''''''''''''''''''''''''''''''
 
     ' Robotx
