@@ -3,7 +3,7 @@ Imports classFtMscLib.FtLibDeclarations
 Imports RoboTX_Ctrl_FENRATRA
 
 ''' <summary>
-''' The jobs of RoboTX_Ctrl_FENRATRA (F1..F11), run through its form's default instance, as
+''' The jobs of RoboTX_Ctrl_FENRATRA, run through its form's default instance, as
 ''' My.Application starts it, on the ftMscLib stand-in and the device files beside these tests.
 ''' </summary>
 Public Class FrmHelloTests
@@ -24,7 +24,7 @@ Public Class FrmHelloTests
     End Property
 
     <Fact>
-    Public Sub F1_StartOpensTheFormTitlesItLogsTheLibraryAndListsItsPorts()
+    Public Sub StartOpensTheFormTitlesItLogsTheLibraryAndListsItsPorts()
         Dim title = "", log = "", channels As String() = Nothing
         RunProgram("ports.dev", Sub()
                                     title = form.Text
@@ -38,7 +38,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub F3_ConnectOpensTheControllerAndLogsItsInfo()
+    Public Sub ConnectOpensTheControllerAndLogsItsInfo()
         Start("ports.dev")
         Connect("COM3")
         Assert.Equal("disconnect", Hello.btnComConnect.Text)
@@ -51,7 +51,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub F4_DisconnectClosesTheDevice()
+    Public Sub DisconnectClosesTheDevice()
         Start("ports.dev")
         Connect("COM3")
         Hello.btnComConnect.PerformClick()
@@ -64,7 +64,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub F5_ProcessRunsItsCyclesAndStopsTheMotor()
+    Public Sub ProcessRunsItsCyclesAndStopsTheMotor()
         Start("ports.dev")
         Connect("COM3")
         Hello.btnMainOperation.PerformClick()
@@ -81,7 +81,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub F6_StartButtonAndEndSwitchesDriveTheCarrier()
+    Public Sub StartButtonAndEndSwitchesDriveTheCarrier()
         Start("carrier.dev")
         Connect("COM3")
         Hello.btnMainOperation.PerformClick()
@@ -97,7 +97,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub F7_F8_WhiteSamplesTheCardAndTheStopShowsItsDigit()
+    Public Sub WhiteSamplesTheCardAndTheStopShowsItsDigit()
         Start("scan.dev")
         Connect("COM3")
         Hello.btnMainOperation.PerformClick()
@@ -126,7 +126,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub F8_RescalesWidthsThatDoNotRoundToACode()
+    Public Sub RescalesWidthsThatDoNotRoundToACode()
         Start("ports.dev")
         Readings(10, 10, 10, 10, 35, 35, 10, 35, 10, 10, 10)
         RawDataEncoding()
@@ -135,7 +135,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub F8_DecodesAScanOfMoreThanAHundredRuns()
+    Public Sub DecodesAScanOfMoreThanAHundredRuns()
         Start("ports.dev")
         ' A hundred narrow runs of noise, then the bars of "0" and one last run.
         Readings(Enumerable.Repeat(1, 100).Concat({10, 10, 10, 20, 20, 10, 20, 10, 10, 10}).ToArray())
@@ -144,7 +144,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub F8_ShowsErrorWhenNoWidthsGiveOneDigit()
+    Public Sub ShowsErrorWhenNoWidthsGiveOneDigit()
         Start("ports.dev")
         Readings(10, 10, 10, 10, 10, 10, 10, 10, 10, 10, 10)
         RawDataEncoding()
@@ -154,7 +154,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub F11_CloseShutsTheDeviceAndTheLibrary()
+    Public Sub CloseShutsTheDeviceAndTheLibrary()
         Start("ports.dev")
         Connect("COM3")
         form.Close()

@@ -2,7 +2,7 @@ Imports System.Linq
 Imports RoboTX_MelvoVex
 
 ''' <summary>
-''' The jobs of RoboTX_MelvoVex (M1..M14), run through its form's default instance, as
+''' The jobs of RoboTX_MelvoVex, run through its form's default instance, as
 ''' My.Application starts it, on the ftMscLib stand-in and the device files beside these tests.
 ''' </summary>
 Public Class FrmHelloTests
@@ -39,7 +39,7 @@ Public Class FrmHelloTests
     End Function
 
     <Fact>
-    Public Sub M1_StartOpensTheChartWithItsPictureAndIconAndListsThePorts()
+    Public Sub StartOpensTheChartWithItsPictureAndIconAndListsThePorts()
         Dim title = "", rate = "", log = "", icon As Drawing.Icon = Nothing, picture As Drawing.Image = Nothing, channels As String() = Nothing
         RunProgram("ports.dev", Sub()
                                     title = form.Text
@@ -58,7 +58,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M3_ConnectOpensTheControllerAndLogsItsInfo()
+    Public Sub ConnectOpensTheControllerAndLogsItsInfo()
         Start("ports.dev")
         Connect("COM3")
         Assert.Equal("disconnect", Hello.btnComConnect.Text)
@@ -69,7 +69,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M4_DisconnectClosesTheDevice()
+    Public Sub DisconnectClosesTheDevice()
         Start("ports.dev")
         Connect("COM3")
         Hello.btnComConnect.PerformClick()
@@ -80,7 +80,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M5_ProcessEnablesStartClearAndScroll()
+    Public Sub ProcessEnablesStartClearAndScroll()
         Start("ports.dev")
         Connect("COM3")
         Hello.btnMainOperation.PerformClick()
@@ -93,7 +93,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M6_SamplingReadsTheInputsAndShiftsTheChartWhenItFills()
+    Public Sub SamplingReadsTheInputsAndShiftsTheChartWhenItFills()
         Record(41)
         ' Input n goes to column n + 1 as 0 or 100.
         For Each row In Enumerable.Range(1, 41)
@@ -104,7 +104,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M7_StopHaltsAndEnablesSaveAndContinueGoesOn()
+    Public Sub StopHaltsAndEnablesSaveAndContinueGoesOn()
         Record(45)
         Hello.cmdStop.PerformClick()
         Dim stopped = glDataColMax
@@ -119,7 +119,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M5_M7_ProcessOffAndOnThenContinueKeepsTheChartsTime()
+    Public Sub ProcessOffAndOnThenContinueKeepsTheChartsTime()
         Record(45)
         Hello.btnMainOperation.PerformClick()
         Dim shown = Labels()
@@ -130,7 +130,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M8_ClearEmptiesTheChartAndTheData()
+    Public Sub ClearEmptiesTheChartAndTheData()
         Record(5)
         Hello.cmdStop.PerformClick()
         Hello.cmdClear.PerformClick()
@@ -141,7 +141,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M9_RateSetsTheTimerAndTheLabelsAndClearsTheRecording()
+    Public Sub RateSetsTheTimerAndTheLabelsAndClearsTheRecording()
         Record(3)
         Hello.btnMainOperation.PerformClick()
         Hello.cboDrawRate.SelectedItem = "250ms"
@@ -152,7 +152,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M10_ScrollRedrawsFromTheChosenPlaceHeldAtTheLastGroup()
+    Public Sub ScrollRedrawsFromTheChosenPlaceHeldAtTheLastGroup()
         Record(45)
         Hello.cmdStop.PerformClick()
         Dim samples = glDataColMax
@@ -164,7 +164,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M11_SaveWritesTheRowsAsCsv()
+    Public Sub SaveWritesTheRowsAsCsv()
         Record(3)
         Hello.cmdStop.PerformClick()
         Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".csv")
@@ -181,7 +181,7 @@ Public Class FrmHelloTests
     End Sub
 
     <Fact>
-    Public Sub M14_CloseShutsTheDeviceAndTheLibrary()
+    Public Sub CloseShutsTheDeviceAndTheLibrary()
         Start("ports.dev")
         Connect("COM3")
         form.Close()

@@ -70,7 +70,7 @@ Public MustInherit Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub F2_M2_OnlyAChosenComEntryEnablesConnect()
+    Public Sub OnlyAChosenComEntryEnablesConnect()
         Start("ports.dev")
         Dim channels = Find(Of ComboBox)("cboComConnections")
         Dim connect = Find(Of Button)("btnComConnect")
@@ -84,7 +84,7 @@ Public MustInherit Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub F3_M3_APortWithoutControllerShowsTheConnectionError()
+    Public Sub APortWithoutControllerShowsTheConnectionError()
         Start("ports.dev")
         Assert.Equal(ProgramName & " - connection error", AnswerDialog(Sub() Connect("COM1")))
         Assert.Equal("connect", Find(Of Button)("btnComConnect").Text)
@@ -92,7 +92,7 @@ Public MustInherit Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub F9_M12_ShowOperationLogTogglesTheLogAndTheFormHeight()
+    Public Sub ShowOperationLogTogglesTheLogAndTheFormHeight()
         Start("ports.dev")
         Dim show = Find(Of CheckBox)("chkShowOperationLog")
         Dim log = Find(Of ListBox)("lstbOperationLog")
@@ -106,7 +106,7 @@ Public MustInherit Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub F10_M13_InfoShowsTheVersionInfo()
+    Public Sub InfoShowsTheVersionInfo()
         Start("ports.dev")
         Assert.Equal(ProgramName & " - version info", AnswerDialog(Sub() Find(Of Button)("btnInfo").PerformClick()))
     End Sub
