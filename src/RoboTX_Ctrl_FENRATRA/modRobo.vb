@@ -418,7 +418,7 @@ Module modRobo
         Dim openError As UInteger
         Dim sTextZtc As New System.Text.StringBuilder(45)
 
-        ' glFtHdl receives the device handle and openError the error code, which is compared with 0.
+        ' glFtHdl receives the device handle and openError the error code, which is checked.
         glFtHdl = ftxOpenComDevice(glComSelectionMod, 38400, openError)
 
         sTextZtc = New System.Text.StringBuilder(100)

@@ -108,7 +108,7 @@ Module modMainWC001
     'Program Code
     Dim lErrCde As UInteger
 
-    ' Configures inputs 0 to 7 as digital resistance inputs before the first read in WorkingCycle001.
+    ' Configures inputs 0 to 7 as digital resistance inputs before WorkingCycle001 reads them.
     lErrCde = ftxSetUniConfig(glFtHdl, 0, 0, ROBOTXC_MODE_RESISTANCE, ROBOTXC_MODE_DIGITAL)
     lErrCde = ftxSetUniConfig(glFtHdl, 0, 1, ROBOTXC_MODE_RESISTANCE, ROBOTXC_MODE_DIGITAL)
     lErrCde = ftxSetUniConfig(glFtHdl, 0, 2, ROBOTXC_MODE_RESISTANCE, ROBOTXC_MODE_DIGITAL)
